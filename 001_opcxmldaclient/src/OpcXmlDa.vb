@@ -83,9 +83,9 @@ Namespace Global.Opc.Da
             <Out(), XmlAttribute()> ByRef MoreElements As Boolean) As <XmlElement("BrowseResult")> ReplyBase
             Dim results() As Object = Me.Invoke("Browse", New Object() {PropertyNames, LocaleID, ClientRequestHandle, ItemPath, ItemName, ContinuationPoint, _
                 MaxElementsReturned, BrowseFilter, ElementNameFilter, VendorFilter, ReturnAllProperties, ReturnPropertyValues, ReturnErrorText})
-            Elements = CType(results(1), BrowseElement())
-            Errors = CType(results(2), OPCError())
-            ContinuationPoint = CStr(results(3))
+            ContinuationPoint = CStr(results(1))
+            Elements = CType(results(2), BrowseElement())
+            Errors = CType(results(3), OPCError())
             MoreElements = CBool(results(4))
             Return CType(results(0), ReplyBase)
         End Function

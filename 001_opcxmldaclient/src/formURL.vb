@@ -38,7 +38,7 @@ Public Class formURL
         tmpUrl = cbServiceUrl.Text
         con = setServer(tmpUrl)
         If con = "" Then
-            If cbServiceUrl.SelectedIndex >= 0 Then cbServiceUrl.Items.RemoveAt(cbServiceUrl.SelectedIndex)
+            If cbServiceUrl.SelectedIndex >= 0 Then cbServiceUrl.Items.Remove(tmpUrl)
             cbServiceUrl.Items.Insert(0, tmpUrl)
             Me.Close()
         Else

@@ -232,7 +232,7 @@ Module [global]
             Do
                 If subWindows(i).valid Then
                     subWindows(i).window.Close()
-                    windowMenu.MenuItems.Remove(subWindows(i).windowMenuItem)
+                    If windowMenu.MenuItems.Contains(subWindows(i).windowMenuItem) Then windowMenu.MenuItems.Remove(subWindows(i).windowMenuItem)
                     subWindows(i).valid = False
                     menuHandles(i) = CType(0, System.IntPtr)
                 End If

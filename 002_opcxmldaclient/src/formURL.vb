@@ -50,7 +50,7 @@ Public Class formURL
 
         If res = "" Then
             If Me.cbServiceUrl.SelectedIndex >= 0 Then
-                Me.cbServiceUrl.Items.RemoveAt(Me.cbServiceUrl.SelectedIndex)
+                Me.cbServiceUrl.Items.Remove(ssUrl)
             End If
             ' A URL picked from the list moves to the top instead of appearing twice.
             Me.cbServiceUrl.Items.Insert(0, ssUrl)
