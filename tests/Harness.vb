@@ -91,6 +91,11 @@ Public Module Harness
                         End Function)
     End Function
 
+    ' The user leaves a field: its LostFocus handler runs.
+    Public Sub Leave(ByVal field As Control)
+        GetType(Control).GetMethod("OnLostFocus", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(field, New Object() {EventArgs.Empty})
+    End Sub
+
     ' A click on a toolbar button.
     Public Sub Press(ByVal bar As ToolBar, ByVal text As String)
         Dim button As ToolBarButton = bar.Buttons.Cast(Of ToolBarButton)().First(Function(b) b.Text = text)

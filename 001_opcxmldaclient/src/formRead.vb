@@ -75,7 +75,7 @@ Public Class formRead
                     itemI.SubItems(5).Text = ""
                 End If
                 ' valore
-                If Not results.Items(iCont).Value.GetType.IsArray Then
+                If Not TypeOf results.Items(iCont).Value Is Array Then
                     ' Array values are not written; the value column keeps its prior text.
                     itemI.SubItems(2).Text = CStr(results.Items(iCont).Value)
                 End If

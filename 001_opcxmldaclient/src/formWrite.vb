@@ -37,7 +37,7 @@ Public Class formWrite
                         .Quality = New OPCQuality
                         With .Quality
                             copyIf2(.LimitField, Me.GItemList1.cbLimitField.Items.IndexOf(item.SubItems(7).Text))
-                            copyIf2(.QualityField, Me.GItemList1.cbLimitField.Items.IndexOf(item.SubItems(3).Text))
+                            copyIf2(.QualityField, Me.GItemList1.cbQualityField.Items.IndexOf(item.SubItems(3).Text))
                             copyIf(.VendorField, item.SubItems(8).Text)
                         End With
                         copyIfcond(.Timestamp, item.SubItems(4).Text, .TimestampSpecified)

@@ -185,8 +185,8 @@ Module [global]
         Private Sub baseWindowMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) _
             Handles baseWindowMenuItem.Click
             ' Every cloned item shares this handler, so the clicked window is found by its menu
-            ' handle.
-            Dim i As Integer = Array.IndexOf(menuHandles, sender.Handle)
+            ' item.
+            Dim i As Integer = Array.FindIndex(subWindows, Function(w) w.windowMenuItem Is sender)
             If i > -1 Then subWindows(i).window.Select()
         End Sub
 
