@@ -89,6 +89,7 @@ Module Program
             context.Response.StatusCode = 500
             writer.WriteStartElement("soap", "Fault", SOAP)
             writer.WriteStartElement("faultcode", "")
+            writer.WriteAttributeString("xmlns", "opc", Nothing, OpcXmlDa.NS)
             If TypeOf fault Is OpcFault Then
                 writer.WriteQualifiedName(CType(fault, OpcFault).Code, OpcXmlDa.NS)
             Else
