@@ -11,11 +11,7 @@ Public Module Harness
 
     ' Starts the stand-in server and returns its URL, the setting that the programs read.
     Public Function StartServer(ByRef server As Process) As String
-        Dim probe As New TcpListener(IPAddress.Loopback, 0)
-        probe.Start()
-        Dim port As Integer = CType(probe.LocalEndpoint, IPEndPoint).Port
-        probe.Stop()
-        Dim url As String = "http://127.0.0.1:" & port & "/OpcXmlDaService/OpcXmlDaService.asmx"
+        Dim url As String = DeadUrl()
         Dim exe As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "OpcXmlDaServer.exe")
         Dim info As New ProcessStartInfo("mono", """" & exe & """ " & url)
         info.UseShellExecute = False
@@ -25,7 +21,7 @@ Public Module Harness
         Return url
     End Function
 
-    ' A URL on which nothing answers.
+    ' A URL on a free loopback port, on which nothing answers yet.
     Public Function DeadUrl() As String
         Dim probe As New TcpListener(IPAddress.Loopback, 0)
         probe.Start()
