@@ -14,7 +14,7 @@ Public Class Client
         Url = StartServer(server)
         Environment.CurrentDirectory = TempDir(Url)
         StartUi(AddressOf [global].main)
-        WaitFor(Function() formMainI IsNot Nothing AndAlso formMainI.Visible)
+        WaitFor(Function() formMainI IsNot Nothing AndAlso formMainI.IsHandleCreated AndAlso formMainI.Visible)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose

@@ -1,5 +1,7 @@
 ' The rules that the jobs of program 1 rest on: item names, and the copies from the list's text
-' into a request.
+' into a request. In the client's collection, so that the module global first starts in the
+' client's folder.
+<Collection("client")>
 Public Class RuleTests
 
     <Fact>

@@ -86,6 +86,7 @@ Public Class SubscribeTests
                  End Sub)
         h = Handle(w)
         OnUi(Ui, Sub() w.Close())
+        WaitFor(Function() OnUi(Ui, Function() w.IsDisposed))
         AssertForgotten(h)
     End Sub
 

@@ -33,7 +33,7 @@ Public Class ClientTests
         Dim before() As formMain = Application.OpenForms.OfType(Of formMain)().ToArray()
         StartUi(Sub() GetType(formMain).Assembly.EntryPoint.Invoke(Nothing, New Object() {New String() {}}))
         WaitFor(Function()
-                    main = Application.OpenForms.OfType(Of formMain)().FirstOrDefault(Function(f) Not before.Contains(f) AndAlso f.Visible)
+                    main = Application.OpenForms.OfType(Of formMain)().FirstOrDefault(Function(f) Not before.Contains(f) AndAlso f.IsHandleCreated AndAlso f.Visible)
                     Return main IsNot Nothing
                 End Function)
     End Sub
