@@ -179,7 +179,6 @@ Module [global]
         Private windowMenu As MenuItem ' menu padre che contiene le voci
         Private menuSeparator As MenuItem
         Private winsCount As Integer
-        Private menuHandles(maxWins) As IntPtr
 
 
         Private Sub baseWindowMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) _
@@ -202,7 +201,6 @@ Module [global]
             subWindows(i).window = window
             subWindows(i).windowMenuItem = CType(baseWindowMenuItem.CloneMenu, MenuItem)
             subWindows(i).windowMenuItem.Text = window.Text
-            menuHandles(i) = subWindows(i).windowMenuItem.Handle
             windowMenu.MenuItems.Add(subWindows(i).windowMenuItem)
             ' Remove and RefreshCaption look the slot up through Tag, so Tag must stay unchanged
             ' while the window is listed.
@@ -216,7 +214,6 @@ Module [global]
             Dim i As Integer = CType(window.Tag, Integer)
             windowMenu.MenuItems.Remove(subWindows(i).windowMenuItem)
             subWindows(i).valid = False
-            menuHandles(i) = CType(0, System.IntPtr)
             winsCount -= 1
             If winsCount = 0 Then
                 menuSeparator.Visible = False
@@ -234,7 +231,6 @@ Module [global]
                     subWindows(i).window.Close()
                     If windowMenu.MenuItems.Contains(subWindows(i).windowMenuItem) Then windowMenu.MenuItems.Remove(subWindows(i).windowMenuItem)
                     subWindows(i).valid = False
-                    menuHandles(i) = CType(0, System.IntPtr)
                 End If
                 i += 1
             Loop While i < maxWins
