@@ -22,6 +22,13 @@ Public Class Client
     End Sub
 End Class
 
+' The main window, on whose UI thread the tests act.
+Module ClientUi
+    Public Function Ui() As Control
+        Return formMainI
+    End Function
+End Module
+
 <CollectionDefinition("client")>
 Public Class ClientCollection
     Implements ICollectionFixture(Of Client)

@@ -4,10 +4,6 @@ Public Class ListTests
     Public Sub New(ByVal client As Client)
     End Sub
 
-    Private Function Ui() As Control
-        Return formMainI
-    End Function
-
     Private Function Open(Of F As Form)(ByVal menu As MenuItem) As F
         Dim before() As F = OnUi(Ui, Function() Application.OpenForms.OfType(Of F)().ToArray())
         OnUi(Ui, Sub() menu.PerformClick())

@@ -9,10 +9,6 @@ Public Class MainWindowTests
         Me.client = client
     End Sub
 
-    Private Function Ui() As Control
-        Return formMainI
-    End Function
-
     Private Function Names(ByVal nodes As TreeNodeCollection) As String()
         Return OnUi(Ui, Function() nodes.Cast(Of TreeNode)().Select(Function(n) n.Text).ToArray())
     End Function

@@ -7,10 +7,6 @@ Public Class SubscribeTests
     Public Sub New(ByVal client As Client)
     End Sub
 
-    Private Function Ui() As Control
-        Return formMainI
-    End Function
-
     Private Function Column(ByVal list As ListView, ByVal index As Integer) As String()
         Return OnUi(Ui, Function() list.Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(index).Text).ToArray())
     End Function
