@@ -10,9 +10,9 @@ Public Class formOptions
 
     Private Sub buttonOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles buttonOK.Click
 
-        ' An invalid separator leaves both LocaleID and the separator unchanged and keeps the
-        ' dialog open.
-        If Char.IsPunctuation(cbBranchSepChar.Text, 0) Then
+        ' An invalid or empty separator leaves both LocaleID and the separator unchanged and keeps
+        ' the dialog open.
+        If cbBranchSepChar.Text <> "" AndAlso Char.IsPunctuation(cbBranchSepChar.Text, 0) Then
 
             LocaleID = txtLocaleID.Text
 

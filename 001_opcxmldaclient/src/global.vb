@@ -67,7 +67,7 @@ Module [global]
         Else
             formMainI.refreshBranches()
         End If
-        formMainI.ShowDialog()
+        Application.Run(formMainI)
     End Sub
 
     ' DATA CONVERT & HELPERS

@@ -61,7 +61,7 @@ Public Class formMain
 
             Dim startTime As String = "Server avviato alle: " + timeToString(status.StartTime)
             Dim state As String = "Server State: " + bre.ServerState.ToString()
-            Dim elapsed As String = "Tempo trascorso dalla richiesta: " + bre.RcvTime.Subtract(bre.ReplyTime).ToString()
+            Dim elapsed As String = "Tempo trascorso dalla richiesta: " + bre.ReplyTime.Subtract(bre.RcvTime).ToString()
 
             Me.addLog(vbLf + "Vendors: " + status.VendorInfo + vbLf + _
                 "Product Version: " + status.ProductVersion + vbLf + _

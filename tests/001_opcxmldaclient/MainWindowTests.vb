@@ -171,17 +171,20 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
-    Public Sub OptionsRefuseASeparatorThatIsNotPunctuation()
+    Public Sub OptionsRefuseASeparatorThatIsNotPunctuationOrEmpty()
         Dim action As IAsyncResult = Begin(Ui, Sub() formMainI.menuOpt.PerformClick())
         Dim dialog As formOptions = Opened(Of formOptions)(Ui)
-        Dim refused As IAsyncResult = Begin(Ui, Sub()
-                                                    dialog.cbBranchSepChar.Text = "x"
-                                                    dialog.buttonOK.PerformClick()
-                                                End Sub)
-        Assert.Equal("Carattere separatore per i branch non valido", MessageText(Ui))
-        Ui.EndInvoke(refused)
-        Assert.True(OnUi(Ui, Function() dialog.Visible))
-        Assert.Equal(".", BranchSepChar)
+        ' A letter and an empty box are refused alike.
+        For Each invalid As String In {"x", ""}
+            Dim refused As IAsyncResult = Begin(Ui, Sub()
+                                                        dialog.cbBranchSepChar.Text = invalid
+                                                        dialog.buttonOK.PerformClick()
+                                                    End Sub)
+            Assert.Equal("Carattere separatore per i branch non valido", MessageText(Ui))
+            Ui.EndInvoke(refused)
+            Assert.True(OnUi(Ui, Function() dialog.Visible))
+            Assert.Equal(".", BranchSepChar)
+        Next
 
         OnUi(Ui, Sub()
                      dialog.cbBranchSepChar.Text = "/"

@@ -100,6 +100,8 @@ Public Class ClientTests
         Assert.Contains("Vendors: OPC XML-DA stand-in server" & vbCrLf & "Product Version: 1.0" & vbCrLf & "Status Info: running" & vbCrLf & _
             "Interface Version: XML_DA_Version_1_0" & vbCrLf & "Locale Ids: en,  it" & vbCrLf & "Server avviato alle: ", text)
         Assert.Contains("Server State: running" & vbCrLf & "Revised Locale Id: it" & vbCrLf & "Tempo trascorso dalla richiesta: ", text)
+        ' The reply comes after the request is received, so the time between is not negative.
+        Assert.DoesNotContain("Tempo trascorso dalla richiesta: -", text)
         Close()
     End Sub
 
