@@ -150,7 +150,7 @@ Partial Public Class formMain
             Next
             ' Only the first MAX_ELEMENTS_RET elements are shown. The continuation point is not
             ' passed back, so the rest are never fetched.
-            If moreElements Then addToLog("Esistono più di " + MAX_ELEMENTS_RET + " elementi")
+            If moreElements Then addToLog("Esistono più di " & MAX_ELEMENTS_RET & " elementi")
 
         Catch e As Exception
             addToLog(e.Message)
@@ -182,7 +182,7 @@ Partial Public Class formMain
                 lvItems.Items.Add(browseOutText.Name, 2)
             Next
 
-            If moreElem Then addToLog("Esistono più di " + MAX_ELEMENTS_RET + " elementi")
+            If moreElem Then addToLog("Esistono più di " & MAX_ELEMENTS_RET & " elementi")
 
         Catch e As Exception
             addToLog(e.Message)
@@ -324,6 +324,7 @@ Partial Public Class formMain
 
         frm.setItemPath(getCurrentItem())
         frm.ShowDialog()
+        frm.Dispose()
     End Sub
 
     Private Sub MenuItmSel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItmSel.Click

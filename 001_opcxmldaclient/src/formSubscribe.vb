@@ -129,15 +129,15 @@ Partial Public Class formSubscribe
         RequestOptions.ReturnItemName = True
         RequestOptions.ReturnItemPath = True
         ItemList(0) = serverSubHandle
-        lvItems.CreateGraphics()
+        lvItems.CreateGraphics().Dispose()
         While cbCyclicPolling.Checked
             'calcolo tempo watchdog
             watchDog = Now.AddMilliseconds(RefreshTime)
             'invio richiesta
             srv.SubscriptionPolledRefresh(RequestOptions, ItemList, watchDog, Not Actual, CInt(txtWaitTime.Text), Actual, Nothing, replyItemLists, Errors, Nothing)
-            ' Clearing cyclicPollingThread from the UI thread is the stop signal, checked after
-            ' each blocking call.
-            If IsNothing(cyclicPollingThread) Then Exit Sub
+            ' Clearing or replacing cyclicPollingThread from the UI thread is the stop signal,
+            ' checked after each blocking call.
+            If Not cyclicPollingThread Is System.Threading.Thread.CurrentThread Then Exit Sub
             If replyItemLists.Length <> 0 Then
                 'attendo reply e faccio finire il valore como ultimo timestamp
                 bestTimestamp.Reset()
@@ -155,7 +155,7 @@ Partial Public Class formSubscribe
                     ' the test on the line above.
                     If bestTimestamp.dirtyBits(i) Then 'valore update
                         'value 
-                        If Not curValue.Value.GetType().IsArray Then
+                        If Not TypeOf curValue.Value Is Array Then
                             lvi.SubItems(2).Text = curValue.Value
                         End If
                         'quality
@@ -176,7 +176,7 @@ Partial Public Class formSubscribe
             End If
             'voglio che l'utente veda i nuovi dati
             Application.DoEvents()
-            If IsNothing(cyclicPollingThread) Then Exit Sub
+            If Not cyclicPollingThread Is System.Threading.Thread.CurrentThread Then Exit Sub
             Actual = False
             lvItems.Update()
         End While
@@ -351,7 +351,7 @@ Partial Public Class formSubscribe
                 new_lvi.SubItems.Add("")
                 With new_lvi
                     splitItemName(itemName, .SubItems(0).Text, .SubItems(1).Text)
-                    .SubItems.Add(item.Value)
+                    .SubItems.Add(CStr(item.Value))
                     If IsNothing(item.Quality) Then
                         .SubItems.Add("")
                     Else

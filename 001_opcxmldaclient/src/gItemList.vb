@@ -226,6 +226,7 @@ Public Class gItemList
             .setItemPath(joinItemName(lvItems.SelectedItems(0).SubItems(0).Text, lvItems.SelectedItems(0).SubItems(1).Text))
         End With
         fe.ShowDialog()
+        fe.Dispose()
     End Sub
 
     Private Sub buttAddNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles buttAddNew.Click

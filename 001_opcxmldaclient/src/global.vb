@@ -119,7 +119,7 @@ Module [global]
     Public Sub tb2Date(ByRef tb As TextBox, ByVal defaultvalue As String)
         Try
             Dim d As DateTime = CDate(tb.Text)
-            tb.Text = CStr(d.ToString)
+            tb.Text = CStr(d.ToString("o"))
         Catch
             tb.Text = defaultvalue
         End Try
@@ -211,6 +211,7 @@ Module [global]
         End Sub
 
         Sub Remove(ByVal window As Form)
+            If IsNothing(window.Tag) Then Exit Sub
             Dim i As Integer = CType(window.Tag, Integer)
             windowMenu.MenuItems.Remove(subWindows(i).windowMenuItem)
             subWindows(i).valid = False
@@ -221,7 +222,7 @@ Module [global]
         End Sub
 
         Sub RefreshCaption(ByVal window As Form)
-            subWindows(CType(window.Tag, Integer)).windowMenuItem.Text = window.Text
+            If Not IsNothing(window.Tag) Then subWindows(CType(window.Tag, Integer)).windowMenuItem.Text = window.Text
         End Sub
 
         Sub CloseAll()

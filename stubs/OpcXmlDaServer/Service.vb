@@ -112,7 +112,8 @@ Public Class Service
             v.ResultID = Code("E_UNKNOWNITEMNAME")
             Return v
         End If
-        v.Value = it.Value
+        ' The value of an item of bad quality is left out, as a server may leave it.
+        If it.Quality > qualityBits.badWaitingForInitialData Then v.Value = it.Value
         v.ValueTypeQualifier = New XmlQualifiedName(XsdType(it.Value))
         v.Quality = New OPCQuality
         v.Quality.QualityField = it.Quality

@@ -84,7 +84,8 @@ Public Class ListTests
                      list.cbLimitField.Text = "high"
                  End Sub)
         Edit(list.txtVendorField, "7")
-        Edit(list.txtTimestamp, "2026-03-01 10:20:30")
+        Edit(list.txtTimestamp, "2026-03-01 10:20:30.25")
+        Assert.Equal(New Date(2026, 3, 1, 10, 20, 30, 250), CDate(Row(list, 0)(4)))
         Choose(list, 1)
         Edit(list.txtValue, "SN-1")
         Choose(list, 2)

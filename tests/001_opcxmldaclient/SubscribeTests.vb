@@ -1,4 +1,5 @@
 Imports System.Reflection
+Imports System.Threading
 Imports System.Web.Services.Protocols
 
 ' Job 13: the subscription window against the stand-in server, and the rules it rests on.
@@ -28,6 +29,9 @@ Public Class SubscribeTests
         Assert.Equal("Deve essere presente almeno un elemento nella lista", MessageText(Ui))
         Ui.EndInvoke(refused)
 
+        ' Count is of bad quality, so the server sends it without a value.
+        Srv.Write(New RequestOptions, New WriteRequestItemList With {.Items = {New ItemValue With {.ItemName = "Plant.Line1.Count", _
+            .Value = 42, .Quality = New OPCQuality With {.QualityField = qualityBits.bad}}}}, False, Nothing, Nothing)
         OnUi(Ui, Sub()
                      itemsClipboard.Clear()
                      itemsClipboard.AddRange({"Plant.Line1.Temperature", "Plant.Line1.Count"})
@@ -53,7 +57,8 @@ Public Class SubscribeTests
                  End Sub)
         Assert.Equal({"Temperature", "Count"}, Column(w.lvItems, 1))
         Assert.Equal({"Plant.Line1", "Plant.Line1"}, Column(w.lvItems, 0))
-        Assert.Equal("good", Column(w.lvItems, 3)(0))
+        Assert.Equal({"good", "bad"}, Column(w.lvItems, 3))
+        Assert.Equal("", Column(w.lvItems, 2)(1))
         OnUi(Ui, Sub() w.txtHoldTime.Text = "1100")
         OnUi(Ui, Sub() w.buttSubPolledRefresh.PerformClick())
         Assert.Equal({"Temperature", "Count", "Temperature"}, Column(w.lvItems, 1))
@@ -64,6 +69,16 @@ Public Class SubscribeTests
         ' Cyclic polling keeps one row an item, sorted by name, up to date until unchecked.
         OnUi(Ui, Sub() w.cbCyclicPolling.Checked = True)
         WaitFor(Function() Column(w.lvItems, 1).SequenceEqual({"Count", "Temperature"}))
+        ' Unchecked and checked again while the loop waits on the server: the old loop ends.
+        Dim old As Thread = CType(GetType(formSubscribe).GetField("cyclicPollingThread", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(w), Thread)
+        OnUi(Ui, Sub()
+                     w.cbCyclicPolling.Checked = False
+                     w.cbCyclicPolling.Checked = True
+                 End Sub)
+        Assert.True(old.Join(5000))
+        WaitFor(Function() Column(w.lvItems, 1).SequenceEqual({"Count", "Temperature"}))
+        WaitFor(Function() Column(w.lvItems, 3)(0) = "bad")
+        Assert.Equal("", Column(w.lvItems, 2)(0))
         Dim first As String = Column(w.lvItems, 4)(1)
         WaitFor(Function() Column(w.lvItems, 4)(1) <> first)
         OnUi(Ui, Sub() w.cbCyclicPolling.Checked = False)
