@@ -3,7 +3,7 @@ Option Explicit On
 Module [global]
     Public formMainI As formMain
     Public Srv As New OpcXmlDa
-    Public MAX_ELEMENTS_RET As Object = 200
+    Public MAX_ELEMENTS_RET As Integer = 200
     Public formURLdlg As New formURL
     Public subWinColl As SubWindowCollection
     Public itemsClipboard As New ArrayList
@@ -26,18 +26,18 @@ Module [global]
             ' never the 0 that means "not started".
             _crHandleCounter = rnd.Next(999999999) + 1
         End If
-        ' The sum is done in Double because 1.0E+9 is a Double. 999999999 wraps to 0 and returns
-        ' "000000000", and the next call then picks a new random start.
-        _crHandleCounter = CType((_crHandleCounter + 1) Mod 1.0E+9, Integer)
-        getClientHandle = Format(_crHandleCounter.ToString.PadLeft(9, "0"c))
+        ' 999999999 wraps to 0 and returns "000000000", and the next call then picks a new random
+        ' start.
+        _crHandleCounter = (_crHandleCounter + 1) Mod 1000000000
+        getClientHandle = _crHandleCounter.ToString.PadLeft(9, "0"c)
     End Function
 
 
     Public Function timeToString(ByVal time As Date) As String
         ' Parts are not zero-padded: 09:05:03.007 becomes "9:5:3.7".
-        timeToString = CStr( _
+        timeToString = _
             time.Hour.ToString & ":" & time.Minute.ToString & ":" & _
-            time.Second.ToString & "." & time.Millisecond.ToString)
+            time.Second.ToString & "." & time.Millisecond.ToString
     End Function
 
     Public Function setServer(ByVal SrvUrl As String) As String
@@ -84,7 +84,7 @@ Module [global]
 
     Public Sub splitItemName(ByVal ItemName As String, ByRef path As String, ByRef name As String)
         Dim p() As String = ItemName.Split(CChar(BranchSepChar))
-        name = CStr(p(p.Length - 1))
+        name = p(p.Length - 1)
         If p.Length > 1 Then
             ' Path is everything before the last separator: "a.b.c" gives path "a.b" and name "c".
             ' Only the first character of BranchSepChar splits. An empty ItemName gives "" for
@@ -101,7 +101,7 @@ Module [global]
             ' CInt rounds half to even and uses the current culture: "2.5" becomes "2", "3.5"
             ' becomes "4". Text that cannot be converted falls back to defaultvalue.
             Dim I As Integer = CInt(tb.Text)
-            tb.Text = CStr(I.ToString)
+            tb.Text = I.ToString
         Catch
             tb.Text = defaultvalue
         End Try
@@ -110,7 +110,7 @@ Module [global]
     Public Sub tb2Single(ByRef tb As TextBox, ByVal defaultvalue As String)
         Try
             Dim i As Single = CSng(tb.Text)
-            tb.Text = CStr(i.ToString)
+            tb.Text = i.ToString
         Catch
             tb.Text = defaultvalue
         End Try
@@ -119,7 +119,7 @@ Module [global]
     Public Sub tb2Date(ByRef tb As TextBox, ByVal defaultvalue As String)
         Try
             Dim d As DateTime = CDate(tb.Text)
-            tb.Text = CStr(d.ToString("o"))
+            tb.Text = d.ToString("o")
         Catch
             tb.Text = defaultvalue
         End Try
@@ -199,7 +199,7 @@ Module [global]
                 If i = maxWins Then Exit Sub
             End While
             subWindows(i).window = window
-            subWindows(i).windowMenuItem = CType(baseWindowMenuItem.CloneMenu, MenuItem)
+            subWindows(i).windowMenuItem = baseWindowMenuItem.CloneMenu
             subWindows(i).windowMenuItem.Text = window.Text
             windowMenu.MenuItems.Add(subWindows(i).windowMenuItem)
             ' Remove and RefreshCaption look the slot up through Tag, so Tag must stay unchanged

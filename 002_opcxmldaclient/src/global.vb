@@ -20,7 +20,7 @@ Module [global]
         ' Wraps below 1e9 to keep nine digits; for example, 41 gives "000000042". If it wraps to
         ' zero, the next call picks a new random value.
         _ciHandle = (_ciHandle + 1) Mod 1000000000
-        Return Format(_ciHandle.ToString().PadLeft(9, "0"c), "")
+        Return _ciHandle.ToString().PadLeft(9, "0"c)
     End Function
 
 
