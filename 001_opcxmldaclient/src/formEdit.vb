@@ -10,47 +10,47 @@ Public Class formEdit
     ''' raised to the caller.
     ''' </summary>
     Public Sub setItemPath(ByVal rItemPath As String)
-        Dim req1 As New ReadRequestItemList
-        Dim repl11 As New ReplyBase
-        Dim repl12 As ReplyItemList
-        Dim errs1() As OPCError
-        Dim ropt1 As New RequestOptions
-        Dim ite As ItemValue
-        Dim e As OPCError
-        Dim e1 As Exception
+        Dim request As New ReadRequestItemList
+        Dim reply As New ReplyBase
+        Dim results As ReplyItemList
+        Dim errors() As OPCError
+        Dim options As New RequestOptions
+        Dim item As ItemValue
+        Dim err As OPCError
+        Dim ex As Exception
 
         txtItemName.Text = rItemPath
 
-        ropt1.ReturnErrorText = True
-        ropt1.ReturnItemTime = True
-        ropt1.ClientRequestHandle = getClientHandle()
-        ropt1.LocaleID = LocaleID
+        options.ReturnErrorText = True
+        options.ReturnItemTime = True
+        options.ClientRequestHandle = getClientHandle()
+        options.LocaleID = LocaleID
         '
-        req1.MaxAgeSpecified = False  '-- Questo comando serve perchè se il campo diventa, sotto, obbligatorio
-        req1.Items = New ReadRequestItem(0) {}
-        req1.Items(0) = New ReadRequestItem
-        req1.Items(0).ItemName = rItemPath
+        request.MaxAgeSpecified = False  '-- Questo comando serve perchè se il campo diventa, sotto, obbligatorio
+        request.Items = New ReadRequestItem(0) {}
+        request.Items(0) = New ReadRequestItem
+        request.Items(0).ItemName = rItemPath
         Try
-            repl11 = Srv.Read(ropt1, req1, repl12, errs1)
-            For Each e In errs1
-                formMainI.addToLog(e.ID.Name & "    " & e.Text)
+            reply = Srv.Read(options, request, results, errors)
+            For Each err In errors
+                formMainI.addToLog(err.ID.Name & "    " & err.Text)
             Next
             ' Only one item is requested, so one pass is expected. With several, the last would
             ' win.
-            For Each ite In repl12.Items
+            For Each item In results.Items
                 ' The combo lists must stay in the same order as the limitBits and qualityBits
                 ' values, because index and enum value are cast directly into each other here and
                 ' again when writing.
-                cbLimitField.SelectedIndex = CInt(ite.Quality.LimitField)
-                cbQualityField.SelectedIndex = CInt(ite.Quality.QualityField)
-                txtVendorField.Text = isntNothing(ite.Quality.VendorField)
-                txtTimestamp.Text = CStr(ite.Timestamp)
-                txtValue.Text = CStr(ite.Value)
-                cbValueTypeQualifier.Text = isntNothing(ite.ValueTypeQualifier)
+                cbLimitField.SelectedIndex = CInt(item.Quality.LimitField)
+                cbQualityField.SelectedIndex = CInt(item.Quality.QualityField)
+                txtVendorField.Text = isntNothing(item.Quality.VendorField)
+                txtTimestamp.Text = CStr(item.Timestamp)
+                txtValue.Text = CStr(item.Value)
+                cbValueTypeQualifier.Text = isntNothing(item.ValueTypeQualifier)
             Next
 
-        Catch e1
-            formMainI.addToLog(e1.Message)
+        Catch ex
+            formMainI.addToLog(ex.Message)
 
         End Try
 
@@ -65,20 +65,19 @@ Public Class formEdit
     End Sub
 
     Private Sub buttOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles buttOk.Click
-        Dim req2 As New WriteRequestItemList
-        Dim repl21 As New ReplyBase
-        Dim errs2() As OPCError
-        Dim repl22 As ReplyItemList
-        Dim ropt2 As New RequestOptions
+        Dim request As New WriteRequestItemList
+        Dim reply As New ReplyBase
+        Dim errors() As OPCError
+        Dim results As ReplyItemList
+        Dim options As New RequestOptions
         Dim intera As Integer
-        Dim e11 As Exception
-        Dim e22 As OPCError
-        Dim et As Exception
+        Dim ex As Exception
+        Dim err As OPCError
         '------------
-        req2.Items = New ItemValue(0) {}
-        req2.Items(0) = New ItemValue
+        request.Items = New ItemValue(0) {}
+        request.Items(0) = New ItemValue
         Try
-            With req2.Items(0)
+            With request.Items(0)
                 If cbValueTypeQualifier.Text <> "" Then .ValueTypeQualifier = New XmlQualifiedName(cbValueTypeQualifier.Text)
                 .ItemName = txtItemName.Text
                 .Quality = New OPCQuality
@@ -97,22 +96,22 @@ Public Class formEdit
                 copyIfcond(.Timestamp, txtTimestamp.Text, .TimestampSpecified)
                 .Value = txtValue.Text
             End With
-        Catch e11
-            MsgBox(e11.Message)
+        Catch ex
+            MsgBox(ex.Message)
             Exit Sub
         End Try
         '-----------chiamata server
-        ropt2.ReturnErrorText = True
-        ropt2.ClientRequestHandle = getClientHandle()
-        ropt2.LocaleID = LocaleID
+        options.ReturnErrorText = True
+        options.ClientRequestHandle = getClientHandle()
+        options.LocaleID = LocaleID
         Try
-            repl21 = Srv.Write(ropt2, req2, False, repl22, errs2)
+            reply = Srv.Write(options, request, False, results, errors)
             ' Per-item errors from the server are only logged, and the dialog still closes.
-            For Each e22 In errs2
-                formMainI.addToLog(e22.ID.Name & "    " & e22.Text)
+            For Each err In errors
+                formMainI.addToLog(err.ID.Name & "    " & err.Text)
             Next
-        Catch et
-            MsgBox(et.Message)
+        Catch ex
+            MsgBox(ex.Message)
             Exit Sub
         End Try
         '---------------
