@@ -22,7 +22,7 @@ Public Class formRead
         Dim reply As New ReplyBase
 
         Dim opt As New RequestOptions
-        Dim items1 As New ReadRequestItemList
+        Dim itemList As New ReadRequestItemList
 
         opt.ReturnErrorText = True
         opt.ReturnItemTime = True
@@ -32,20 +32,20 @@ Public Class formRead
         ' An empty box leaves MaxAgeSpecified False, so no MaxAge is serialized into the request;
         ' a value also needs the flag set.
         If txtMaxAge.Text = "" Then
-            items1.MaxAgeSpecified = False
+            itemList.MaxAgeSpecified = False
         Else
-            items1.MaxAge = CInt(txtMaxAge.Text)
-            items1.MaxAgeSpecified = True
+            itemList.MaxAge = CInt(txtMaxAge.Text)
+            itemList.MaxAgeSpecified = True
         End If
 
         ' Items is filled by position, so row cont of the list becomes request item cont.
-        ReDim items1.Items(GItemList1.lvItems.Items.Count)
+        ReDim itemList.Items(GItemList1.lvItems.Items.Count)
 
         Dim cont As Integer
 
         For cont = 0 To GItemList1.lvItems.Items.Count - 1
-            items1.Items(cont) = New ReadRequestItem
-            items1.Items(cont).ItemName = joinItemName(GItemList1.lvItems.Items(cont).SubItems(0).Text, GItemList1.lvItems.Items(cont).SubItems(1).Text)
+            itemList.Items(cont) = New ReadRequestItem
+            itemList.Items(cont).ItemName = joinItemName(GItemList1.lvItems.Items(cont).SubItems(0).Text, GItemList1.lvItems.Items(cont).SubItems(1).Text)
         Next
 
         Dim results As ReplyItemList
@@ -53,7 +53,7 @@ Public Class formRead
         Try
 
 
-            reply = Srv.Read(opt, items1, results, Errors)
+            reply = Srv.Read(opt, itemList, results, Errors)
 
             Dim err As Opc.Da.OPCError
 
@@ -81,7 +81,7 @@ Public Class formRead
                 End If
                 itemI.SubItems(6).Text = isntNothing(results.Items(iCont).ValueTypeQualifier)
                 ' timestamp
-                itemI.SubItems(4).Text = isntNothing((results.Items(iCont).Timestamp))
+                itemI.SubItems(4).Text = isntNothing(results.Items(iCont).Timestamp)
                 If IsNothing(results.Items(iCont).Quality) Then
                     itemI.SubItems(7).Text = ""
                     itemI.SubItems(3).Text = ""
@@ -97,9 +97,9 @@ Public Class formRead
                 itemI = Nothing
             Next
 
-        Catch ExC As Exception
+        Catch ex As Exception
             ' Rows updated before a failure keep their new values.
-            MsgBox(ExC.Message, MsgBoxStyle.Exclamation, Nothing)
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, Nothing)
             Exit Sub
         End Try
 
