@@ -43,7 +43,7 @@ Partial Class formMain
     Friend WithEvents MenuItmMod As System.Windows.Forms.MenuItem
     Friend WithEvents menuItmSep As System.Windows.Forms.MenuItem
     Friend WithEvents tbbAddWin1 As System.Windows.Forms.ToolBarButton
-    Friend WithEvents tbbSeparetor2 As System.Windows.Forms.ToolBarButton
+    Friend WithEvents tbbSeparator2 As System.Windows.Forms.ToolBarButton
     Friend WithEvents tbbAddWin2 As System.Windows.Forms.ToolBarButton
     Friend WithEvents tbbAddWin3 As System.Windows.Forms.ToolBarButton
     Friend WithEvents MenuItem1 As System.Windows.Forms.MenuItem
@@ -51,7 +51,7 @@ Partial Class formMain
     Friend WithEvents MenuItem10 As System.Windows.Forms.MenuItem
     Friend WithEvents menuURL As System.Windows.Forms.MenuItem
     Friend WithEvents menuClose As System.Windows.Forms.MenuItem
-    Friend WithEvents menuGetSatus As System.Windows.Forms.MenuItem
+    Friend WithEvents menuGetStatus As System.Windows.Forms.MenuItem
     Friend WithEvents menuOpt As System.Windows.Forms.MenuItem
     Friend WithEvents MenuItem12 As System.Windows.Forms.MenuItem
     Friend WithEvents MenuItem7 As System.Windows.Forms.MenuItem
@@ -83,7 +83,7 @@ Partial Class formMain
         Me.tbbAddWin1 = New System.Windows.Forms.ToolBarButton
         Me.tbbAddWin2 = New System.Windows.Forms.ToolBarButton
         Me.tbbAddWin3 = New System.Windows.Forms.ToolBarButton
-        Me.tbbSeparetor2 = New System.Windows.Forms.ToolBarButton
+        Me.tbbSeparator2 = New System.Windows.Forms.ToolBarButton
         Me.ilToolbar = New System.Windows.Forms.ImageList(Me.components)
         Me.SplitterV = New System.Windows.Forms.Splitter
         Me.SplitterH = New System.Windows.Forms.Splitter
@@ -106,7 +106,7 @@ Partial Class formMain
         Me.MenuItem1 = New System.Windows.Forms.MenuItem
         Me.menuURL = New System.Windows.Forms.MenuItem
         Me.MenuItem10 = New System.Windows.Forms.MenuItem
-        Me.menuGetSatus = New System.Windows.Forms.MenuItem
+        Me.menuGetStatus = New System.Windows.Forms.MenuItem
         Me.menuOpt = New System.Windows.Forms.MenuItem
         Me.MenuItem6 = New System.Windows.Forms.MenuItem
         Me.menuClose = New System.Windows.Forms.MenuItem
@@ -161,7 +161,7 @@ Partial Class formMain
         '
         'toolBar
         '
-        Me.toolBar.Buttons.AddRange(New System.Windows.Forms.ToolBarButton() {Me.tbbURL, Me.GetStatus, Me.tbbRefresh, Me.tbSeparator1, Me.tbbAddWin1, Me.tbbAddWin2, Me.tbbAddWin3, Me.tbbSeparetor2})
+        Me.toolBar.Buttons.AddRange(New System.Windows.Forms.ToolBarButton() {Me.tbbURL, Me.GetStatus, Me.tbbRefresh, Me.tbSeparator1, Me.tbbAddWin1, Me.tbbAddWin2, Me.tbbAddWin3, Me.tbbSeparator2})
         Me.toolBar.ButtonSize = New System.Drawing.Size(55, 36)
         Me.toolBar.DropDownArrows = True
         Me.toolBar.ImageList = Me.ilToolbar
@@ -211,9 +211,9 @@ Partial Class formMain
         Me.tbbAddWin3.Text = "Write list"
         Me.tbbAddWin3.ToolTipText = "Crea una lista di Item da aggiornare"
         '
-        'tbbSeparetor2
+        'tbbSeparator2
         '
-        Me.tbbSeparetor2.Style = System.Windows.Forms.ToolBarButtonStyle.Separator
+        Me.tbbSeparator2.Style = System.Windows.Forms.ToolBarButtonStyle.Separator
         '
         'ilToolbar
         '
@@ -353,7 +353,7 @@ Partial Class formMain
         'MenuItem1
         '
         Me.MenuItem1.Index = 0
-        Me.MenuItem1.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.menuURL, Me.MenuItem10, Me.menuGetSatus, Me.menuOpt, Me.MenuItem6, Me.menuClose})
+        Me.MenuItem1.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.menuURL, Me.MenuItem10, Me.menuGetStatus, Me.menuOpt, Me.MenuItem6, Me.menuClose})
         Me.MenuItem1.Text = "&Server"
         '
         'menuURL
@@ -366,10 +366,10 @@ Partial Class formMain
         Me.MenuItem10.Index = 1
         Me.MenuItem10.Text = "-"
         '
-        'menuGetSatus
+        'menuGetStatus
         '
-        Me.menuGetSatus.Index = 2
-        Me.menuGetSatus.Text = "&Stato"
+        Me.menuGetStatus.Index = 2
+        Me.menuGetStatus.Text = "&Stato"
         '
         'menuOpt
         '

@@ -127,7 +127,7 @@ Partial Public Class formMain
     Public Sub makeTree(ByRef node As System.Windows.Forms.TreeNode, ByVal path As String)
         Dim sContPoint As String, errorArray() As OPCError
         Dim browseArray() As BrowseElement, moreElements As Boolean
-        Dim errs As OPCError
+        Dim err As OPCError
         Dim browsElem As BrowseElement
         Dim treeNode As System.Windows.Forms.TreeNode
         Dim reply As ReplyBase
@@ -137,8 +137,8 @@ Partial Public Class formMain
             reply = Srv.Browse(nspc, LocaleID, getClientHandle, "", path, sContPoint, _
                     MAX_ELEMENTS_RET, browseFilter.branch, "", "", False, False, True, browseArray, errorArray, moreElements)
 
-            For Each errs In errorArray
-                addToLog(errs.ID.Name & "    " & errs.Text)
+            For Each err In errorArray
+                addToLog(err.ID.Name & "    " & err.Text)
             Next
             For Each browsElem In browseArray
                 treeNode = New TreeNode
@@ -158,9 +158,9 @@ Partial Public Class formMain
     End Sub
     Private Sub refreshItems()
         Dim path As String, clientHandle As Object
-        Dim realContPoint As String, errorsText() As OPCError
-        Dim browseElementText() As BrowseElement, moreElem As Boolean
-        Dim ret As ReplyBase, browseOutText As BrowseElement, errors As OPCError
+        Dim contPoint As String, errorArray() As OPCError
+        Dim browseArray() As BrowseElement, moreElements As Boolean
+        Dim ret As ReplyBase, browsElem As BrowseElement, err As OPCError
 
         path = getCurrentPath()
         clientHandle = getClientHandle()
@@ -170,19 +170,19 @@ Partial Public Class formMain
         lvProperties.Items.Clear()
 
         Try
-            ret = Srv.Browse(Nothing, LocaleID, clientHandle, "", path, realContPoint, _
+            ret = Srv.Browse(Nothing, LocaleID, clientHandle, "", path, contPoint, _
                         MAX_ELEMENTS_RET, browseFilter.item, ItemNameFilter, "", False, False, True, _
-                        browseElementText, errorsText, moreElem)
+                        browseArray, errorArray, moreElements)
 
-            For Each errors In errorsText
-                addToLog(errors.ID.Name & "    " & errors.Text)
+            For Each err In errorArray
+                addToLog(err.ID.Name & "    " & err.Text)
             Next
 
-            For Each browseOutText In browseElementText
-                lvItems.Items.Add(browseOutText.Name, 2)
+            For Each browsElem In browseArray
+                lvItems.Items.Add(browsElem.Name, 2)
             Next
 
-            If moreElem Then addToLog("Esistono più di " & MAX_ELEMENTS_RET & " elementi")
+            If moreElements Then addToLog("Esistono più di " & MAX_ELEMENTS_RET & " elementi")
 
         Catch e As Exception
             addToLog(e.Message)
@@ -193,7 +193,7 @@ Partial Public Class formMain
     End Sub
     Private Sub refreshProperties()
         Dim j As Integer
-        Dim errors() As OPCError, errText As OPCError, retProperty() As PropertyReplyList, prop As PropertyReplyList
+        Dim errors() As OPCError, err As OPCError, retProperty() As PropertyReplyList, prop As PropertyReplyList
         Dim items() As ItemIdentifier, ret As ReplyBase
         Dim it As ListViewItem
 
@@ -208,8 +208,8 @@ Partial Public Class formMain
         Try
             ret = Srv.GetProperties(items, Nothing, LocaleID, getClientHandle, "", True, True, True, retProperty, errors)
 
-            For Each errText In errors
-                addToLog(errText.ID.Name & "    " & errText.Text)
+            For Each err In errors
+                addToLog(err.ID.Name & "    " & err.Text)
             Next
 
             For Each prop In retProperty
@@ -351,7 +351,7 @@ Partial Public Class formMain
 
 #End Region
 
-    Private Sub menuGetSatus_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles menuGetSatus.Click
+    Private Sub menuGetStatus_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles menuGetStatus.Click
         callGetStatus()
     End Sub
 
