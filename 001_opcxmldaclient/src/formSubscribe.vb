@@ -90,7 +90,7 @@ Partial Public Class formSubscribe
         Dim watchDog As System.DateTime
         Dim Errors() As OPCError
         Dim Actual As Boolean = True
-        Dim bestTimestamp As bestTimestampList
+        Dim bestTimestamps As bestTimestampList
         Dim RefreshTime As Int32
         Dim i As Int32
         Dim curValue As ItemValue
@@ -105,7 +105,7 @@ Partial Public Class formSubscribe
         'preparo lista...
         lvItems.Items.Clear()
         itemCount = GItemList1.lvItems.Items.Count
-        bestTimestamp = New bestTimestampList(itemCount)
+        bestTimestamps = New bestTimestampList(itemCount)
         For i = 0 To itemCount - 1
             lvi = New ListViewItem
             'reserve space subitems
@@ -118,12 +118,12 @@ Partial Public Class formSubscribe
             lvItems.Items.Add(lvi)
             'add it to the internal array
             With GItemList1.lvItems.Items.Item(i)
-                bestTimestamp.items(i).ItemName = joinItemName(.SubItems.Item(0).Text, .SubItems.Item(1).Text)
+                bestTimestamps.items(i).ItemName = joinItemName(.SubItems.Item(0).Text, .SubItems.Item(1).Text)
             End With
         Next
         ' After sorting, display row i shows items(i), not GItemList1 row i; the first cycle
         ' writes the names to match.
-        bestTimestamp.Sort()
+        bestTimestamps.Sort()
         'Imposto proprietà richiesta
         RequestOptions.ReturnItemTime = True
         RequestOptions.ReturnItemName = True
@@ -134,26 +134,26 @@ Partial Public Class formSubscribe
             'calcolo tempo watchdog
             watchDog = Now.AddMilliseconds(RefreshTime)
             'invio richiesta
-            srv.SubscriptionPolledRefresh(RequestOptions, ItemList, watchDog, Not Actual, CInt(txtWaitTime.Text), Actual, Nothing, replyItemLists, Errors, Nothing)
+            Srv.SubscriptionPolledRefresh(RequestOptions, ItemList, watchDog, Not Actual, CInt(txtWaitTime.Text), Actual, Nothing, replyItemLists, Errors, Nothing)
             ' Clearing or replacing cyclicPollingThread from the UI thread is the stop signal,
             ' checked after each blocking call.
             If Not cyclicPollingThread Is System.Threading.Thread.CurrentThread Then Exit Sub
             If replyItemLists.Length <> 0 Then
                 'attendo reply e faccio finire il valore como ultimo timestamp
-                bestTimestamp.Reset()
-                bestTimestamp.TryToPut(replyItemLists(0).Items)
+                bestTimestamps.Reset()
+                bestTimestamps.TryToPut(replyItemLists(0).Items)
                 'cerco gli item con risposte, aggiorno il timestamp
-                For i = 0 To UBound(bestTimestamp.items)
-                    If bestTimestamp.dirtyBits(i) Or Actual Then
+                For i = 0 To UBound(bestTimestamps.items)
+                    If bestTimestamps.dirtyBits(i) Or Actual Then
                         lvi = lvItems.Items(i)
-                        curValue = replyItemLists(0).Items(bestTimestamp.items(i).index)
+                        curValue = replyItemLists(0).Items(bestTimestamps.items(i).index)
                         If Actual Then 'all'inizio di ogni polling piazzop path e nome item
-                            splitItemName(bestTimestamp.items(i).ItemName, lvi.SubItems(0).Text, lvi.SubItems(1).Text)
+                            splitItemName(bestTimestamps.items(i).ItemName, lvi.SubItems(0).Text, lvi.SubItems(1).Text)
                         End If
                     End If
                     ' curValue was set above in this same iteration, because a set bit also passes
                     ' the test on the line above.
-                    If bestTimestamp.dirtyBits(i) Then 'valore update
+                    If bestTimestamps.dirtyBits(i) Then 'valore update
                         'value 
                         If Not TypeOf curValue.Value Is Array Then
                             lvi.SubItems(2).Text = curValue.Value
@@ -235,7 +235,7 @@ Partial Public Class formSubscribe
         Dim rcvday As Integer
         Try
             tempo = DateAndTime.Timer
-            reply = srv.Subscribe(rOptions, SubscribeRequestItemList, False, 600000, subscribeResult, errors, serverSubHandle)
+            reply = Srv.Subscribe(rOptions, SubscribeRequestItemList, False, 600000, subscribeResult, errors, serverSubHandle)
             tempo2 = DateAndTime.Timer
             ' One-way delay is half the round trip minus the server's own time: sent at 100.0,
             ' back at 100.4, server took 0.1 s, so Delay = 0.15 s.
@@ -325,7 +325,7 @@ Partial Public Class formSubscribe
         Dim RequestOptions As RequestOptions
         Dim replyItemLists() As SubscribePolledRefreshReplyItemList
         Dim lastWatchdog As Date
-        Dim dirtyBits As Boolean
+        Dim bufferOverflow As Boolean
         Dim itemName As String
         'e ora...
         RequestOptions = New RequestOptions
@@ -337,7 +337,7 @@ Partial Public Class formSubscribe
         lastWatchdog = Now.AddMilliseconds(CDbl(txtHoldTime.Text) + clockOffset * 1000)
         itemList(0) = serverSubHandle
         Try
-            srv.SubscriptionPolledRefresh(RequestOptions, itemList, lastWatchdog, True, CInt(txtWaitTime.Text), False, Nothing, replyItemLists, errors, dirtyBits)
+            Srv.SubscriptionPolledRefresh(RequestOptions, itemList, lastWatchdog, True, CInt(txtWaitTime.Text), False, Nothing, replyItemLists, errors, bufferOverflow)
             For Each errore As OPCError In errors
                 formMainI.addToLog(errore.ID.Name + "    " + errore.Text)
             Next
@@ -376,7 +376,7 @@ Partial Public Class formSubscribe
     ''' </summary>
     Private Sub buttSubCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles buttSubCancel.Click
         Try
-            srv.SubscriptionCancel(serverSubHandle, getClientHandle())
+            Srv.SubscriptionCancel(serverSubHandle, getClientHandle())
         Catch ex As Exception
             formMainI.addToLog(ex.Message)
         End Try
