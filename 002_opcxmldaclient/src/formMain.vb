@@ -39,7 +39,7 @@ Public Class formMain
         Dim versions As String
         Dim locales As String
         Try
-            Dim bre As ReplyBase = Srv.GetStatus(LocaleID, getClientHandle(), status)
+            Dim reply As ReplyBase = Srv.GetStatus(LocaleID, getClientHandle(), status)
 
             If status.SupportedLocaleIDs.Length <> 0 Then
                 Dim loc As String
@@ -60,8 +60,8 @@ Public Class formMain
             End If
 
             Dim startTime As String = "Server avviato alle: " + timeToString(status.StartTime)
-            Dim state As String = "Server State: " + bre.ServerState.ToString()
-            Dim elapsed As String = "Tempo trascorso dalla richiesta: " + bre.ReplyTime.Subtract(bre.RcvTime).ToString()
+            Dim state As String = "Server State: " + reply.ServerState.ToString()
+            Dim elapsed As String = "Tempo trascorso dalla richiesta: " + reply.ReplyTime.Subtract(reply.RcvTime).ToString()
 
             Me.addLog(vbLf + "Vendors: " + status.VendorInfo + vbLf + _
                 "Product Version: " + status.ProductVersion + vbLf + _
@@ -70,7 +70,7 @@ Public Class formMain
                 "Locale Ids: " + locales + vbLf + _
                 startTime + vbLf + _
                 state + vbLf + _
-                "Revised Locale Id: " + bre.RevisedLocaleID + vbLf + _
+                "Revised Locale Id: " + reply.RevisedLocaleID + vbLf + _
                 elapsed + vbLf)
         Catch ex As System.Exception
             addLog(ex.Message)
@@ -94,17 +94,17 @@ Public Class formMain
     Public Sub makeTree(ByRef node As TreeNode, ByVal path As String)
         Try
 
-            Dim srvCtp As String
+            Dim contPoint As String
             Dim elements() As BrowseElement
             Dim errors() As OPCError
             Dim more As Boolean
             Dim propertyAvailable() As System.Xml.XmlQualifiedName
 
-            Dim bre As ReplyBase = Srv.Browse(propertyAvailable, LocaleID, getClientHandle(), "", path, srvCtp, 100, browseFilter.branch, "", "", True, False, True, elements, errors, more)
+            Dim reply As ReplyBase = Srv.Browse(propertyAvailable, LocaleID, getClientHandle(), "", path, contPoint, 100, browseFilter.branch, "", "", True, False, True, elements, errors, more)
 
-            Dim oerr As OPCError
-            For Each oerr In errors
-                addLog(oerr.ID.Name + "    " + oerr.Text)
+            Dim err As OPCError
+            For Each err In errors
+                addLog(err.ID.Name + "    " + err.Text)
 
             Next
             Dim be As BrowseElement
@@ -128,14 +128,13 @@ Public Class formMain
     End Sub
 
     Private Sub toolBar_ButtonClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolBarButtonClickEventArgs) Handles toolBar.ButtonClick
-        Dim d As DialogResult
         ' Buttons are matched by their Text, so renaming a button in the designer stops its
         ' action.
         Select Case e.Button.Text
             Case "Server"
                 formURLdlg.cbServiceUrl.SelectedIndex = 0
                 formURLdlg.Owner = Me
-                d = formURLdlg.ShowDialog()
+                formURLdlg.ShowDialog()
 
             Case "GetStatus"
                 callGetStatus()
@@ -166,20 +165,20 @@ Public Class formMain
 
         lvItems.Items.Clear()
         Try
-            Dim srvCtp As String
+            Dim contPoint As String
             Dim elements() As BrowseElement
             Dim errors() As OPCError
             Dim more As Boolean
             Dim propertyAvailable() As System.Xml.XmlQualifiedName
 
-            Dim bre As ReplyBase
+            Dim reply As ReplyBase
             ' Keep browsing while the server reports more items, adding each batch to the list.
             Do
-                bre = Srv.Browse(propertyAvailable, LocaleID, clienthandle, "", path, srvCtp, 100, browseFilter.item, "", "", False, False, True, elements, errors, more)
+                reply = Srv.Browse(propertyAvailable, LocaleID, clienthandle, "", path, contPoint, 100, browseFilter.item, "", "", False, False, True, elements, errors, more)
 
-                Dim oerr As OPCError
-                For Each oerr In errors
-                    addLog(oerr.ID.Name + "    " + oerr.Text)
+                Dim err As OPCError
+                For Each err In errors
+                    addLog(err.ID.Name + "    " + err.Text)
 
                 Next
                 Dim be As BrowseElement

@@ -11,29 +11,29 @@ Public Class formURL
 
         Dim line As String
         Dim n As Integer
-        Dim FileToOpen As Integer = 1
+        Dim fileNumber As Integer = 1
 
         ' FileOpen fails if file number 1 is still open, so close it first.
-        FileClose(FileToOpen)
+        FileClose(fileNumber)
 
         Try
-            FileOpen(FileToOpen, "OpcXmlDa.SrvUrls", OpenMode.Input, OpenAccess.Read)
+            FileOpen(fileNumber, "OpcXmlDa.SrvUrls", OpenMode.Input, OpenAccess.Read)
             n = 0
             ' Reads at most 20 lines; blank ones are skipped but still counted.
             Do
-                line = LineInput(FileToOpen)
+                line = LineInput(fileNumber)
                 If Not (Trim(line) = "") Then
                     Me.cbServiceUrl.Items.Add(line)
                 End If
-                If (EOF(FileToOpen) = True) Then
+                If (EOF(fileNumber) = True) Then
                     Exit Do
                 End If
                 n = n + 1
             Loop Until n > 19
             'chiude il file
-            FileClose(FileToOpen)
+            FileClose(fileNumber)
         Catch
-            FileClose(FileToOpen)
+            FileClose(fileNumber)
             ' Any failure, even an empty file, leaves only the default.
             Me.cbServiceUrl.Items.Clear()
             Me.cbServiceUrl.Items.Add("http://localhost/OpcXmlDaService/OpcXmlDaService.asmx")
@@ -42,18 +42,18 @@ Public Class formURL
     End Sub
 
     Private Sub buttonOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles buttonOK.Click
-        Dim ssUrl, res As String
+        Dim url, res As String
 
-        ssUrl = Me.cbServiceUrl.Text
+        url = Me.cbServiceUrl.Text
 
-        res = setServer(ssUrl, Me.Owner)
+        res = setServer(url, Me.Owner)
 
         If res = "" Then
             If Me.cbServiceUrl.SelectedIndex >= 0 Then
-                Me.cbServiceUrl.Items.Remove(ssUrl)
+                Me.cbServiceUrl.Items.Remove(url)
             End If
             ' A URL picked from the list moves to the top instead of appearing twice.
-            Me.cbServiceUrl.Items.Insert(0, ssUrl)
+            Me.cbServiceUrl.Items.Insert(0, url)
             Me.Close()
         Else
             MsgBox(res, MsgBoxStyle.Exclamation)
