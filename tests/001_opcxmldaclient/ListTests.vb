@@ -1,4 +1,4 @@
-' Jobs 8, 11, 12 and 14: the item list windows against the stand-in server.
+' The item list windows (edit, read, write, Window menu) against the stand-in server.
 <Collection("client")>
 Public Class ListTests
     Public Sub New(ByVal client As Client)

@@ -1,6 +1,6 @@
 Imports System.Diagnostics
 
-' Jobs 1 to 7, 9, 10 and 15: the main window against the stand-in server.
+' The main window against the stand-in server.
 <Collection("client")>
 Public Class MainWindowTests
     Private ReadOnly client As Client
@@ -47,7 +47,7 @@ Public Class MainWindowTests
         Assert.Equal({"Plant", "Tanks"}, Names(root.Nodes))
     End Sub
 
-    ' Job 1 without a server, and job 15, in a child process, as Chiudi ends the process.
+    ' The start without a server, and Chiudi, in a child process, as Chiudi ends the process.
     <Fact>
     Public Sub StartWithoutServerLogsTheErrorAndCloseSavesTheUrlList()
         Dim dead As String = DeadUrl()

@@ -1,4 +1,4 @@
-' The rules that the jobs of program 1 rest on: item names, and the copies from the list's text
+' The rules that program 1 rests on: item names, and the copies from the list's text
 ' into a request. In the client's collection, so that the module global first starts in the
 ' client's folder.
 <Collection("client")>

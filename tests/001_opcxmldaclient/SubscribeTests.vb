@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports System.Threading
 Imports System.Web.Services.Protocols
 
-' Job 13: the subscription window against the stand-in server, and the rules it rests on.
+' The subscription window against the stand-in server, and the rules it rests on.
 <Collection("client")>
 Public Class SubscribeTests
     Public Sub New(ByVal client As Client)

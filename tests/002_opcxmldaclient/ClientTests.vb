@@ -17,7 +17,7 @@ Public Class StandIn
     End Sub
 End Class
 
-' Jobs 16 to 21: program 2 started as its application framework starts it, one run a test, in a
+' Program 2 started as its application framework starts it, one run a test, in a
 ' folder of its own that holds the URL list, against the stand-in server.
 Public Class ClientTests
     Implements IClassFixture(Of StandIn)
