@@ -16,7 +16,7 @@ Partial Class formRead
     Friend WithEvents txtMaxAge As System.Windows.Forms.TextBox
     Friend WithEvents GItemList1 As opc_xml_da_client.gItemList
     Friend WithEvents buttClose As System.Windows.Forms.Button
-    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents buttMain As System.Windows.Forms.Button
 
     Private components As System.ComponentModel.IContainer
 
@@ -26,7 +26,7 @@ Partial Class formRead
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
         Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(formRead))
         Me.Panel1 = New System.Windows.Forms.Panel
-        Me.Button1 = New System.Windows.Forms.Button
+        Me.buttMain = New System.Windows.Forms.Button
         Me.buttClose = New System.Windows.Forms.Button
         Me.Label1 = New System.Windows.Forms.Label
         Me.txtMaxAge = New System.Windows.Forms.TextBox
@@ -37,20 +37,20 @@ Partial Class formRead
         '
         'Panel1
         '
-        Me.Panel1.Controls.AddRange(New System.Windows.Forms.Control() {Me.Button1, Me.buttClose, Me.Label1, Me.txtMaxAge, Me.buttRead})
+        Me.Panel1.Controls.AddRange(New System.Windows.Forms.Control() {Me.buttMain, Me.buttClose, Me.Label1, Me.txtMaxAge, Me.buttRead})
         Me.Panel1.Dock = System.Windows.Forms.DockStyle.Top
         Me.Panel1.Location = New System.Drawing.Point(0, 0)
         Me.Panel1.Name = "Panel1"
         Me.Panel1.Size = New System.Drawing.Size(696, 48)
         Me.Panel1.TabIndex = 2
         '
-        'Button1
+        'buttMain
         '
-        Me.Button1.Location = New System.Drawing.Point(368, 8)
-        Me.Button1.Name = "Button1"
-        Me.Button1.Size = New System.Drawing.Size(112, 32)
-        Me.Button1.TabIndex = 4
-        Me.Button1.Text = "&<<"
+        Me.buttMain.Location = New System.Drawing.Point(368, 8)
+        Me.buttMain.Name = "buttMain"
+        Me.buttMain.Size = New System.Drawing.Size(112, 32)
+        Me.buttMain.TabIndex = 4
+        Me.buttMain.Text = "&<<"
         '
         'buttClose
         '

@@ -123,7 +123,7 @@ Public Class formRead
 
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+    Private Sub buttMain_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles buttMain.Click
         ' Restores the main window if minimized, otherwise brings it to front.
         If formMainI.WindowState = FormWindowState.Minimized Then formMainI.WindowState = FormWindowState.Normal Else formMainI.Activate()
     End Sub

@@ -32,7 +32,7 @@ Partial Public Class formSubscribe
     Friend WithEvents buttSubCancel As System.Windows.Forms.Button
     Friend WithEvents chQuality As System.Windows.Forms.ColumnHeader
     Friend WithEvents buttsubCancel2 As System.Windows.Forms.Button
-    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents buttClose2 As System.Windows.Forms.Button
     Friend WithEvents cbBuffer As System.Windows.Forms.CheckBox
     Friend WithEvents cbCyclicPolling As System.Windows.Forms.CheckBox
     Friend WithEvents chTimestamp As System.Windows.Forms.ColumnHeader
@@ -41,9 +41,9 @@ Partial Public Class formSubscribe
     Friend WithEvents buttClose As System.Windows.Forms.Button
     Friend WithEvents buttSubPolledRefresh As System.Windows.Forms.Button
     Friend WithEvents GItemList1 As gItemList
-    Friend WithEvents Button2 As System.Windows.Forms.Button
+    Friend WithEvents buttMain2 As System.Windows.Forms.Button
     Friend WithEvents TabPage1 As System.Windows.Forms.TabPage
-    Friend WithEvents Button3 As System.Windows.Forms.Button
+    Friend WithEvents buttMain As System.Windows.Forms.Button
 
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
         Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(formSubscribe))
@@ -51,7 +51,7 @@ Partial Public Class formSubscribe
         Me.TabPage1 = New System.Windows.Forms.TabPage
         Me.GItemList1 = New gItemList
         Me.Panel1 = New System.Windows.Forms.Panel
-        Me.Button3 = New System.Windows.Forms.Button
+        Me.buttMain = New System.Windows.Forms.Button
         Me.buttClose = New System.Windows.Forms.Button
         Me.buttSubCancel = New System.Windows.Forms.Button
         Me.buttSubscribe = New System.Windows.Forms.Button
@@ -69,11 +69,11 @@ Partial Public Class formSubscribe
         Me.chTimestamp = New System.Windows.Forms.ColumnHeader
         Me.chError = New System.Windows.Forms.ColumnHeader
         Me.Panel2 = New System.Windows.Forms.Panel
-        Me.Button2 = New System.Windows.Forms.Button
+        Me.buttMain2 = New System.Windows.Forms.Button
         Me.cbCyclicPolling = New System.Windows.Forms.CheckBox
         Me.buttClear = New System.Windows.Forms.Button
         Me.buttSubPolledRefresh = New System.Windows.Forms.Button
-        Me.Button1 = New System.Windows.Forms.Button
+        Me.buttClose2 = New System.Windows.Forms.Button
         Me.buttsubCancel2 = New System.Windows.Forms.Button
         Me.Label3 = New System.Windows.Forms.Label
         Me.txtWaitTime = New System.Windows.Forms.TextBox
@@ -121,7 +121,7 @@ Partial Public Class formSubscribe
         '
         'Panel1
         '
-        Me.Panel1.Controls.Add(Me.Button3)
+        Me.Panel1.Controls.Add(Me.buttMain)
         Me.Panel1.Controls.Add(Me.buttClose)
         Me.Panel1.Controls.Add(Me.buttSubCancel)
         Me.Panel1.Controls.Add(Me.buttSubscribe)
@@ -136,13 +136,13 @@ Partial Public Class formSubscribe
         Me.Panel1.Size = New System.Drawing.Size(688, 80)
         Me.Panel1.TabIndex = 3
         '
-        'Button3
+        'buttMain
         '
-        Me.Button3.Location = New System.Drawing.Point(448, 2)
-        Me.Button3.Name = "Button3"
-        Me.Button3.Size = New System.Drawing.Size(112, 30)
-        Me.Button3.TabIndex = 7
-        Me.Button3.Text = "&<<"
+        Me.buttMain.Location = New System.Drawing.Point(448, 2)
+        Me.buttMain.Name = "buttMain"
+        Me.buttMain.Size = New System.Drawing.Size(112, 30)
+        Me.buttMain.TabIndex = 7
+        Me.buttMain.Text = "&<<"
         '
         'buttClose
         '
@@ -265,11 +265,11 @@ Partial Public Class formSubscribe
         '
         'Panel2
         '
-        Me.Panel2.Controls.Add(Me.Button2)
+        Me.Panel2.Controls.Add(Me.buttMain2)
         Me.Panel2.Controls.Add(Me.cbCyclicPolling)
         Me.Panel2.Controls.Add(Me.buttClear)
         Me.Panel2.Controls.Add(Me.buttSubPolledRefresh)
-        Me.Panel2.Controls.Add(Me.Button1)
+        Me.Panel2.Controls.Add(Me.buttClose2)
         Me.Panel2.Controls.Add(Me.buttsubCancel2)
         Me.Panel2.Controls.Add(Me.Label3)
         Me.Panel2.Controls.Add(Me.txtWaitTime)
@@ -281,13 +281,13 @@ Partial Public Class formSubscribe
         Me.Panel2.Size = New System.Drawing.Size(688, 64)
         Me.Panel2.TabIndex = 4
         '
-        'Button2
+        'buttMain2
         '
-        Me.Button2.Location = New System.Drawing.Point(512, 2)
-        Me.Button2.Name = "Button2"
-        Me.Button2.Size = New System.Drawing.Size(112, 30)
-        Me.Button2.TabIndex = 7
-        Me.Button2.Text = "&<<"
+        Me.buttMain2.Location = New System.Drawing.Point(512, 2)
+        Me.buttMain2.Name = "buttMain2"
+        Me.buttMain2.Size = New System.Drawing.Size(112, 30)
+        Me.buttMain2.TabIndex = 7
+        Me.buttMain2.Text = "&<<"
         '
         'cbCyclicPolling
         '
@@ -317,13 +317,13 @@ Partial Public Class formSubscribe
         Me.buttSubPolledRefresh.TabIndex = 5
         Me.buttSubPolledRefresh.Text = "&SubscriptionPolledRefresh"
         '
-        'Button1
+        'buttClose2
         '
-        Me.Button1.Location = New System.Drawing.Point(512, 32)
-        Me.Button1.Name = "Button1"
-        Me.Button1.Size = New System.Drawing.Size(112, 30)
-        Me.Button1.TabIndex = 10
-        Me.Button1.Text = "Chiudi"
+        Me.buttClose2.Location = New System.Drawing.Point(512, 32)
+        Me.buttClose2.Name = "buttClose2"
+        Me.buttClose2.Size = New System.Drawing.Size(112, 30)
+        Me.buttClose2.TabIndex = 10
+        Me.buttClose2.Text = "Chiudi"
         '
         'buttsubCancel2
         '

@@ -309,7 +309,7 @@ Partial Public Class formSubscribe
         tb2Integer(txtWaitTime, "2000")
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+    Private Sub buttClose2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles buttClose2.Click
         'senza tocchi pulsanti a sotto
         Me.Close()
 
@@ -430,11 +430,11 @@ Partial Public Class formSubscribe
         formMainI.Activate()
     End Sub
 
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
-        Button1_Click(sender, e)
+    Private Sub buttMain2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles buttMain2.Click
+        buttClose2_Click(sender, e)
     End Sub
 
-    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
+    Private Sub buttMain_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles buttMain.Click
         ' A minimized main window is restored, otherwise brought to front.
         If formMainI.WindowState = FormWindowState.Minimized Then
             formMainI.WindowState = FormWindowState.Normal

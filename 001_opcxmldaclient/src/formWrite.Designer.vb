@@ -18,7 +18,7 @@ Partial Class formWrite
     Friend WithEvents buttClose As System.Windows.Forms.Button
     Friend WithEvents buttWrite As System.Windows.Forms.Button
     Friend WithEvents GItemList1 As opc_xml_da_client.gItemList
-    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents buttMain As System.Windows.Forms.Button
 
     'NOTA: la procedura che segue è richiesta da Progettazione Windows Form
     'Può essere modificata in Progettazione Windows Form.  
@@ -26,7 +26,7 @@ Partial Class formWrite
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
         Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(formWrite))
         Me.Panel1 = New System.Windows.Forms.Panel
-        Me.Button1 = New System.Windows.Forms.Button
+        Me.buttMain = New System.Windows.Forms.Button
         Me.buttClose = New System.Windows.Forms.Button
         Me.buttWrite = New System.Windows.Forms.Button
         Me.GItemList1 = New opc_xml_da_client.gItemList
@@ -35,7 +35,7 @@ Partial Class formWrite
         '
         'Panel1
         '
-        Me.Panel1.Controls.Add(Me.Button1)
+        Me.Panel1.Controls.Add(Me.buttMain)
         Me.Panel1.Controls.Add(Me.buttClose)
         Me.Panel1.Controls.Add(Me.buttWrite)
         Me.Panel1.Dock = System.Windows.Forms.DockStyle.Top
@@ -44,13 +44,13 @@ Partial Class formWrite
         Me.Panel1.Size = New System.Drawing.Size(688, 48)
         Me.Panel1.TabIndex = 3
         '
-        'Button1
+        'buttMain
         '
-        Me.Button1.Location = New System.Drawing.Point(120, 8)
-        Me.Button1.Name = "Button1"
-        Me.Button1.Size = New System.Drawing.Size(112, 32)
-        Me.Button1.TabIndex = 2
-        Me.Button1.Text = "&<<"
+        Me.buttMain.Location = New System.Drawing.Point(120, 8)
+        Me.buttMain.Name = "buttMain"
+        Me.buttMain.Size = New System.Drawing.Size(112, 32)
+        Me.buttMain.TabIndex = 2
+        Me.buttMain.Text = "&<<"
         '
         'buttClose
         '

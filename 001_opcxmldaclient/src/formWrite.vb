@@ -82,7 +82,7 @@ Public Class formWrite
 
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+    Private Sub buttMain_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles buttMain.Click
         ' A minimized main form is restored; otherwise it is only activated.
         If formMainI.WindowState = FormWindowState.Minimized Then
             formMainI.WindowState = FormWindowState.Normal

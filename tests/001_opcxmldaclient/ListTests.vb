@@ -158,7 +158,7 @@ Public Class ListTests
         ' are clicked as a user would, and their effect is seen by hand.
         OnUi(Ui, Sub()
                      formMainI.MenuWindow.MenuItems(7).PerformClick()
-                     r.Button1.PerformClick()
+                     r.buttMain.PerformClick()
                  End Sub)
 
         OnUi(Ui, Sub() r.Close())
