@@ -431,7 +431,7 @@ Partial Public Class formSubscribe
     End Sub
 
     Private Sub buttMain2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles buttMain2.Click
-        buttClose2_Click(sender, e)
+        buttMain_Click(sender, e)
     End Sub
 
     Private Sub buttMain_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles buttMain.Click

@@ -50,11 +50,14 @@ Public Class SubscribeTests
         Assert.True(OnUi(Ui, Function() w.GItemList1.ListReadOnly And w.buttSubPolledRefresh.Enabled And w.cbCyclicPolling.Enabled And Not w.buttSubscribe.Enabled))
         Assert.InRange(CDbl(GetType(formSubscribe).GetField("clockOffset", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(w)), -1.0, 1.0)
 
-        ' The first refresh returns every item, the next one what changed by then.
+        ' The first refresh returns every item, the next one what changed by then. The Polling
+        ' tab's "<<" leaves the window open.
         OnUi(Ui, Sub()
                      w.TabControl1.SelectedIndex = 1
+                     w.buttMain2.PerformClick()
                      w.buttSubPolledRefresh.PerformClick()
                  End Sub)
+        Assert.False(OnUi(Ui, Function() w.IsDisposed))
         Assert.Equal({"Temperature", "Count"}, Column(w.lvItems, 1))
         Assert.Equal({"Plant.Line1", "Plant.Line1"}, Column(w.lvItems, 0))
         Assert.Equal({"good", "bad"}, Column(w.lvItems, 3))
