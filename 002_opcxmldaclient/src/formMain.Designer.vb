@@ -10,7 +10,7 @@ Partial Class formMain
     Friend WithEvents toolBar As System.Windows.Forms.ToolBar
     Friend WithEvents ilToolbar As System.Windows.Forms.ImageList
     Friend WithEvents tbbURL As System.Windows.Forms.ToolBarButton
-    Friend WithEvents ToolBarButton1 As System.Windows.Forms.ToolBarButton
+    Friend WithEvents tbbRefresh As System.Windows.Forms.ToolBarButton
     Friend WithEvents GetStatus As System.Windows.Forms.ToolBarButton
 
     'Form overrides dispose to clean up the component list.
@@ -37,7 +37,7 @@ Partial Class formMain
         Me.tbLog = New System.Windows.Forms.TextBox
         Me.toolBar = New System.Windows.Forms.ToolBar
         Me.tbbURL = New System.Windows.Forms.ToolBarButton
-        Me.ToolBarButton1 = New System.Windows.Forms.ToolBarButton
+        Me.tbbRefresh = New System.Windows.Forms.ToolBarButton
         Me.ilToolbar = New System.Windows.Forms.ImageList(Me.components)
         Me.SplitterV = New System.Windows.Forms.Splitter
         Me.SplitterH = New System.Windows.Forms.Splitter
@@ -77,7 +77,7 @@ Partial Class formMain
         '
         'toolBar
         '
-        Me.toolBar.Buttons.AddRange(New System.Windows.Forms.ToolBarButton() {Me.tbbURL, Me.GetStatus, Me.ToolBarButton1})
+        Me.toolBar.Buttons.AddRange(New System.Windows.Forms.ToolBarButton() {Me.tbbURL, Me.GetStatus, Me.tbbRefresh})
         Me.toolBar.ButtonSize = New System.Drawing.Size(55, 36)
         Me.toolBar.DropDownArrows = True
         Me.toolBar.ImageList = Me.ilToolbar
@@ -93,11 +93,11 @@ Partial Class formMain
         Me.tbbURL.Text = "Server"
         Me.tbbURL.ToolTipText = "Seleziona il server"
         '
-        'ToolBarButton1
+        'tbbRefresh
         '
-        Me.ToolBarButton1.ImageIndex = 2
-        Me.ToolBarButton1.Text = "Refresh"
-        Me.ToolBarButton1.ToolTipText = "Aggiorna l'albero dei gruppi"
+        Me.tbbRefresh.ImageIndex = 2
+        Me.tbbRefresh.Text = "Refresh"
+        Me.tbbRefresh.ToolTipText = "Aggiorna l'albero dei gruppi"
         '
         'ilToolbar
         '
